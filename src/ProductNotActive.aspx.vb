@@ -41,7 +41,7 @@ Partial Class Reports_ProductNotActive
       End If
 
     Catch ex As Exception
-
+      LblError.Text = ex.ToString
     End Try
   End Sub
 
@@ -97,10 +97,10 @@ Partial Class Reports_ProductNotActive
     Dim sSQL As String
     Dim dtTmp As DataTable
     ' This collects each product sold in the range once. Both date bounds are inclusive. Only
-    ' transaction status 2 or 11, order status 1 or 5 and groups at level 2 count.
+    ' transaction status 2 or 11, order status 1 or 5 and groups at the chosen level count.
     sSQL = "select distinct od.productid from ordertransaction ot, orderdetail od, products p, productdept pd, productgroup pg " & _
                 "where ot.computerid=od.computerid and ot.transactionid=od.transactionid and ot.shopid=" & ShopID & " and ot.saledate >=" & DbUtils.FormatDate(startDate) & " and ot.saledate <=" & DbUtils.FormatDate(EndDate) & _
-                " and ot.transactionstatusid in (2,11) and od.orderstatusid in (1,5) and p.productid=od.productid and pd.productdeptid=p.productdeptid and pd.productgroupid=pg.productgroupid and pg.productlevelid=2"
+                " and ot.transactionstatusid in (2,11) and od.orderstatusid in (1,5) and p.productid=od.productid and pd.productdeptid=p.productdeptid and pd.productgroupid=pg.productgroupid and pg.productlevelid=" & ProductLevelID
     dtTmp = ObjDB.List(sSQL, ObjCnn)
     Dim StrNotIn As String = ""
     Dim i As Integer

@@ -4,7 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' These run against the page that start.sh serves, with the sample rows of db/schema.sql: today
-''' Coffee and Cake are sold at the Main Shop, last year Tea on 30 June and Bread on 1 July.
+''' Coffee and Cake are sold at the Main Shop and Crisps at the Second Shop, last year Tea on 30 June
+''' and Bread on 1 July.
 ''' </summary>
 Public Class ProductNotActiveTests
   Private Const PageUrl As String = "http://localhost:8080/ProductNotActive.aspx"
@@ -62,7 +63,7 @@ Public Class ProductNotActiveTests
   Public Sub PageOpensWithItsListsFilled()
     Dim html As String = GetPage()
     Assert.Equal({"2 Main Shop", "3 Second Shop"}, Options(html, "ddlProductLevel"))
-    Assert.Equal({"-1 -- Select ProductGroup --", "1 Drinks", "2 Food"}, Options(html, "ddlProductGroupID"))
+    Assert.Equal({"-1 -- Select ProductGroup --", "1 Drinks", "2 Food", "4 Snacks"}, Options(html, "ddlProductGroupID"))
     For Each name As String In {"ddlYearByMonth", "ddlStartYearByBetween", "ddlEndYearByBetween", "DDlYear"}
       Assert.Equal(Enumerable.Range(Now.Year - 1, 4).Select(Function(y) If(y = Now.Year, "*", "") & y & " " & y), Options(html, name))
     Next
@@ -77,32 +78,33 @@ Public Class ProductNotActiveTests
   ''' <summary>
   ''' Only transaction status 2 or 11 with order status 1 or 5 at the chosen shop counts as sold:
   ''' Cola (transaction status 3), Bun (order status 2) and Juice (shop 3) stay listed. Deleted
-  ''' groups, departments and products are never listed.
+  ''' groups, departments and products are never listed. At another level, its own sales count.
   ''' </summary>
   <Fact>
   Public Sub MonthListsWhatSoldNothingThatMonthUnderItsGroup()
-    Assert.Equal({"Drinks: D02 Tea, D03 Cola, D04 Juice", "Food: F01 Bread, F05 Bun"}, Show("Period", "RdBtnMonth"))
+    Assert.Equal({"Drinks: D02 Tea, D03 Cola, D04 Juice", "Food: F01 Bread, F05 Bun", "Snacks:"}, Show("Period", "RdBtnMonth"))
+    Assert.Equal({"Drinks:", "Food:", "Snacks: S02 Nuts"}, Show("Period", "RdBtnMonth", "ddlProductLevel", "3"))
   End Sub
 
   <Fact>
   Public Sub MonthCountsASaleOnItsLastDayButNotOneOnTheNextDay()
-    Assert.Equal({"Drinks: D01 Coffee, D03 Cola, D04 Juice", "Food: F01 Bread, F02 Cake, F05 Bun"},
+    Assert.Equal({"Drinks: D01 Coffee, D03 Cola, D04 Juice", "Food: F01 Bread, F02 Cake, F05 Bun", "Snacks:"},
                  Show("Period", "RdBtnMonth", "ddlMonth", "6", "ddlYearByMonth", LastYear))
   End Sub
 
   <Fact>
   Public Sub BetweenRunsFromTheFirstOfTheStartMonthToTheLastDayOfTheEndMonth()
-    Assert.Equal({"Drinks: D01 Coffee, D03 Cola, D04 Juice", "Food: F01 Bread, F02 Cake, F05 Bun"},
+    Assert.Equal({"Drinks: D01 Coffee, D03 Cola, D04 Juice", "Food: F01 Bread, F02 Cake, F05 Bun", "Snacks:"},
                  Show("Period", "RdBtnBetween", "ddlStartMonthByBetween", "5", "ddlStartYearByBetween", LastYear,
                       "ddlEndMonthByBetween", "6", "ddlEndYearByBetween", LastYear))
-    Assert.Equal({"Drinks: D01 Coffee, D02 Tea, D03 Cola, D04 Juice", "Food: F02 Cake, F05 Bun"},
+    Assert.Equal({"Drinks: D01 Coffee, D02 Tea, D03 Cola, D04 Juice", "Food: F02 Cake, F05 Bun", "Snacks:"},
                  Show("Period", "RdBtnBetween", "ddlStartMonthByBetween", "7", "ddlStartYearByBetween", LastYear,
                       "ddlEndMonthByBetween", "12", "ddlEndYearByBetween", LastYear))
   End Sub
 
   <Fact>
   Public Sub YearCoversTheWholeYear()
-    Assert.Equal({"Drinks: D01 Coffee, D03 Cola, D04 Juice", "Food: F02 Cake, F05 Bun"}, Show("Period", "RdBtnYear", "DDlYear", LastYear))
+    Assert.Equal({"Drinks: D01 Coffee, D03 Cola, D04 Juice", "Food: F02 Cake, F05 Bun", "Snacks:"}, Show("Period", "RdBtnYear", "DDlYear", LastYear))
   End Sub
 
   <Fact>
@@ -112,7 +114,7 @@ Public Class ProductNotActiveTests
 
   <Fact>
   Public Sub APeriodWithNoSalesListsEveryProductOfTheLevel()
-    Assert.Equal({"Drinks: D01 Coffee, D02 Tea, D03 Cola, D04 Juice", "Food: F01 Bread, F02 Cake, F05 Bun"},
+    Assert.Equal({"Drinks: D01 Coffee, D02 Tea, D03 Cola, D04 Juice", "Food: F01 Bread, F02 Cake, F05 Bun", "Snacks:"},
                  Show("Period", "RdBtnYear", "DDlYear", (Now.Year + 1).ToString))
   End Sub
 End Class
