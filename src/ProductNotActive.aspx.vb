@@ -19,7 +19,6 @@ Partial Class Reports_ProductNotActive
       If Not IsPostBack Then
         ShowProductLevel()
         ShowProGroup()
-        Dim dStart As DateTime = Now.AddYears(0)
         ' The year and month items must exist before SelectedValue is set to the current year and
         ' month.
         Add_Year()
@@ -36,8 +35,6 @@ Partial Class Reports_ProductNotActive
         Me.ddlStartMonthByBetween.SelectedValue = Now.Month
 
         Me.ddlEndMonthByBetween.SelectedValue = Now.Month
-      Else
-
       End If
 
     Catch ex As Exception
@@ -153,10 +150,7 @@ Partial Class Reports_ProductNotActive
     AddDataTableIntoCbo(dt, ddlProductGroupID, "productgroupname", "productgroupid", -1, True)
   End Sub
   Private Sub ShowProductLevel()
-    Dim dt As New DataTable
-
-
-    dt = SearchProductLevel()
+    Dim dt As DataTable = SearchProductLevel()
     ddlProductLevel.DataTextField = "ProductLevelName"
     ddlProductLevel.DataValueField = "ProductLevelID"
     ddlProductLevel.DataSource = dt
@@ -294,9 +288,7 @@ Partial Class Reports_ProductNotActive
   Protected Sub BtnShowData_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnShowData.Click
     Dim NotInDT As New DataTable
     Dim tmpProGroup As New DataTable
-    Dim tmpPro As DataTable
     Dim dtShow As New DataTable
-    tmpPro = New DataTable
     Dim EndDate As DateTime
     Dim StartDate As DateTime
 
@@ -382,7 +374,6 @@ Partial Class Reports_ProductNotActive
         e.Row.Font.Bold = True
         e.Row.ForeColor = Drawing.Color.Blue
       Else
-        e.Row.Cells(1).Text = e.Row.Cells(1).Text
         e.Row.Cells.RemoveAt(2)
         e.Row.Cells(1).ColumnSpan = 2
 
