@@ -311,13 +311,13 @@ Partial Class Reports_ProductNotActive
 
       If Me.RdBtnBetween.Checked = True Then
 
-        Dim StartYear As DateTime = New DateTime(Me.ddlStartYearByBetween.SelectedValue, Me.ddlStartMonthByBetween.SelectedValue, 1)
-        Dim EndYear As DateTime = New DateTime(Me.ddlEndYearByBetween.SelectedValue, Me.ddlEndMonthByBetween.SelectedValue, 1)
-        ' EndYear is always the 1st of its month, so EndDate becomes the last day of the end
+        Dim StartMonth As DateTime = New DateTime(Me.ddlStartYearByBetween.SelectedValue, Me.ddlStartMonthByBetween.SelectedValue, 1)
+        Dim EndMonth As DateTime = New DateTime(Me.ddlEndYearByBetween.SelectedValue, Me.ddlEndMonthByBetween.SelectedValue, 1)
+        ' EndMonth is always the 1st of its month, so EndDate becomes the last day of the end
         ' month. The range runs from the 1st of the start month to that day.
-        EndDate = EndYear.AddMonths(1).AddDays(-EndYear.Day)
+        EndDate = EndMonth.AddMonths(1).AddDays(-EndMonth.Day)
 
-        SearchProductIDNotActive(Me.ddlProductLevel.SelectedValue, Me.ddlProductGroupID.SelectedValue, Me.ddlProductLevel.SelectedValue, StartYear, EndDate, NotInDT)
+        SearchProductIDNotActive(Me.ddlProductLevel.SelectedValue, Me.ddlProductGroupID.SelectedValue, Me.ddlProductLevel.SelectedValue, StartMonth, EndDate, NotInDT)
 
         tmpProGroup = SearchProductGroup(Me.ddlProductGroupID.SelectedValue)
         ShowData(dtShow, tmpProGroup, NotInDT)
